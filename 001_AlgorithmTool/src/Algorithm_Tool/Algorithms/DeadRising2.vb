@@ -1,0 +1,32 @@
+Namespace Algorithm_Tool.Algorithms
+Public Class DeadRising2
+
+    Public Shared Function DR2CRC(ByVal buf() As Byte, ByVal length As Integer) As UInt32
+        Dim v As UInteger
+        Dim l As UInteger = 0
+
+        Dim crc As UInteger = 0
+        Dim t As UInteger
+        ' The "/" operator divides as Double, so a length of 10 compares l against 2.5.
+        While length / 4 > l
+            crc = buf(l)
+            For j As Integer = 0 To 31
+                t = (v >> 31) Xor crc
+                v = v << 1
+
+                If t And 1 Then
+                    v = v Xor &HEDB88320
+                End If
+
+                crc = crc >> 1
+            Next
+            l += 4
+        End While
+
+        ' This swaps the byte order, so &H11223344 is returned as &H44332211.
+        Return ((crc And 255) << 24 Or (crc And &HFF00) << 8 Or (crc And &HFF0000) >> 8 Or (crc And &HFF000000L) >> 24)
+
+    End Function
+
+End Class
+End Namespace
