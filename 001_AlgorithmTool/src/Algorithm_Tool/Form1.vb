@@ -207,7 +207,7 @@ Public Class Form1
             ' thread the loop below waits for the search thread to stop while messages keep being
             ' pumped.
             BinarySearchThread.Abort()
-            While BinarySearchThread.ThreadState <> System.Threading.ThreadState.Stopped
+            While BinarySearchThread.IsAlive
                 Application.DoEvents()
             End While
 
@@ -441,6 +441,18 @@ Public Class Form1
         Me.ProgressBar1.Invalidate()
         Me.StatusLabel.Invalidate()
 
+    End Sub
+
+    ''' <summary>
+    ''' Shows on TriesLabel the slide loops done out of filelength \ slidestep, e.g. "Slider&lt;Byte&gt;
+    ''' loops completed 3 / 250". The search thread calls it too, so it is marshalled.
+    ''' </summary>
+    Private Sub updateSlideValue(ByVal filelength As Integer, ByVal loopsdone As Integer, ByVal slidestep As Integer)
+        If InvokeRequired Then
+            Invoke(New Action(Of Integer, Integer, Integer)(AddressOf updateSlideValue), filelength, loopsdone, slidestep)
+            Return
+        End If
+        TriesLabel.Text = "Slider<Byte> loops completed " & loopsdone & " / " & filelength \ slidestep
     End Sub
 
     ''' <summary>
