@@ -302,6 +302,9 @@ Public Class Form1
 
         Select Case Type
             Case SecurityType.EAChecksum
+                ' EAChecksum needs at least 4 bytes; a shorter block gives the 4-byte zero result,
+                ' which the unknown-hash search skips.
+                If Data.Length < 4 Then Return New Byte(3) {}
                 Dim EAChecksum As New Algorithm_Tool.Algorithms.EAChecksum()
                 EAChecksum.TransformBlock(Data)
 
@@ -643,8 +646,9 @@ Public Class Form1
 
         ' In the full phase the window starts at bytecount. Test 1 hashes i bytes from there and
         ' test 2 hashes the Gesamtbytes - i bytes from there. After a match, or at the halfway
-        ' point, bytecount moves on by the XPositionNumeric step and i restarts from it.
-        For i As Integer = bytecount To Gesamtbytes - 1
+        ' point, bytecount moves on by the XPositionNumeric step and i restarts from it. As in
+        ' the unknown-hash search, i stops at the middle, so both blocks stay inside the file.
+        For i As Integer = bytecount To Gesamtbytes / 2 - 1
 
             If Me.Cancel = True Then
                 CloseOP(True)
@@ -1147,9 +1151,9 @@ Public Class Form1
                 ' to the SecurityType value.
                 securityTypes.Add(CType(Me.AlgorithmCombo.SelectedIndex, SecurityType))
             Else
-                ' Candidates come from the raw text length, separators included, halved and
-                ' rounded to even: "1234ABCD" gives 4, which selects the CRC32 family.
-                securityTypes = GetSecuritytypes(HexInputBox.TextLength / 2)
+                ' Candidates come from the bytes the text stands for, separators dropped:
+                ' "12 34 AB CD" gives 4, which selects the CRC32 family.
+                securityTypes = GetSecuritytypes(HexToBytes(HexInputBox.Text).Length)
             End If
         Else
             If Me.SingleAlgoCheck.Checked Then

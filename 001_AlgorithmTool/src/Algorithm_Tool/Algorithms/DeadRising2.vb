@@ -23,8 +23,8 @@ Public Class DeadRising2
             l += 4
         End While
 
-        ' This swaps the byte order, so &H11223344 is returned as &H44332211.
-        Return ((crc And 255) << 24 Or (crc And &HFF00) << 8 Or (crc And &HFF0000) >> 8 Or (crc And &HFF000000L) >> 24)
+        ' This swaps the byte order of the CRC register v, so &H11223344 is returned as &H44332211.
+        Return ((v And 255) << 24 Or (v And &HFF00) << 8 Or (v And &HFF0000) >> 8 Or (v And &HFF000000L) >> 24)
 
     End Function
 

@@ -310,11 +310,10 @@ Namespace Algorithm_Tool.Algorithms
             Dim tmp As UInt32
             Dim [rem] As Integer
 
-            ' Empty input returns a single zero byte, not the four bytes every other input
-            ' produces.
+            ' Empty input returns the four-byte value 0, like every other input's four bytes.
             If len = 0 Then
 
-                Dim rbytes As Byte() = New [Byte](0) {}
+                Dim rbytes As Byte() = New [Byte](3) {}
                 rbytes(0) = &H0
                 Return rbytes
             End If
