@@ -15,12 +15,18 @@ Public Class Form1Tests
     End Function
 
     ''' <summary>
-    ''' Clicks Search, waits for the search thread to end and returns the log.
+    ''' Clicks Search, waits for the search thread to end and returns the log. A thread still
+    ''' running after two minutes, such as one held by a message box, is aborted and fails the test.
     ''' </summary>
     Private Shared Function Search(ByVal form As Form1) As String
         form.SearchButton.PerformClick()
         Dim thread As Threading.Thread = GetType(Form1).GetField("BinarySearchThread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
+        Dim watch As Stopwatch = Stopwatch.StartNew()
         While thread.IsAlive
+            If watch.Elapsed.TotalMinutes > 2 Then
+                thread.Abort()
+                Assert.True(False, "The search did not end within two minutes")
+            End If
             Application.DoEvents()
         End While
         Application.DoEvents()
@@ -63,6 +69,22 @@ Public Class Form1Tests
         Assert.Contains("Hash Found # CRC32 #", log)
         Assert.Contains("Hash found @ 600", log)
         Assert.Contains("Calc. started @ 0", log)
+        Assert.Contains("calculated with 600", log)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub KnownHashQuickSearchFindsTheSha1()
+        Dim data As Byte() = RandomFile(644)
+        Dim sha1 As Byte() = Security.Cryptography.SHA1.Create().ComputeHash(data, 0, 600)
+        sha1.CopyTo(data, 600)
+        Dim form As Form1 = OpenWindow(data)
+        form.UnknownHashCheck.Checked = False
+        form.HexInputBox.Text = BitConverter.ToString(sha1).Replace("-", "")
+
+        Dim log As String = Search(form)
+        Assert.Contains("Hash Found # SHA1 #", log)
+        Assert.Contains("Hash found @ 600", log)
         Assert.Contains("calculated with 600", log)
         form.Close()
     End Sub

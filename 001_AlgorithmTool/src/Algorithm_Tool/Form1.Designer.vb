@@ -392,7 +392,7 @@ Partial Class Form1
         'HexInputBox
         '
         Me.HexInputBox.Location = New System.Drawing.Point(13, 32)
-        Me.HexInputBox.MaxLength = 32
+        Me.HexInputBox.MaxLength = 64
         Me.HexInputBox.Name = "TextBox1"
         Me.HexInputBox.Size = New System.Drawing.Size(279, 20)
         Me.HexInputBox.TabIndex = 2

@@ -415,6 +415,8 @@ Public Class Form1
 
         ElseIf bytecount = 16 Then
             types.Add(SecurityType.MD5)
+
+        ElseIf bytecount = 20 Then
             types.Add(SecurityType.SHA1)
 
         ElseIf bytecount = 32 Then
@@ -504,9 +506,9 @@ Public Class Form1
 
         ' Suchhash erzeugen zu überprüfen
         Dim batsdayfase As Byte() = HexToBytes(Value)
-        ' And binds tighter than OrElse, so the accepted hash sizes are exactly 2, 3, 4, 16 and 32
-        ' bytes; every other size ends the run.
-        If batsdayfase Is Nothing OrElse batsdayfase.Length < 2 OrElse batsdayfase.Length > 4 And batsdayfase.Length < 16 OrElse batsdayfase.Length > 16 And batsdayfase.Length < 32 OrElse batsdayfase.Length > 32 Then
+        ' And binds tighter than OrElse, so the accepted hash sizes are exactly 2, 3, 4, 16, 20 and
+        ' 32 bytes; every other size ends the run.
+        If batsdayfase Is Nothing OrElse batsdayfase.Length < 2 OrElse batsdayfase.Length > 4 And batsdayfase.Length < 16 OrElse batsdayfase.Length > 16 And batsdayfase.Length < 32 And batsdayfase.Length <> 20 OrElse batsdayfase.Length > 32 Then
             MsgBox("No hash or Hash of wrong length", MsgBoxStyle.Critical)
             CloseOP(True)
         End If
