@@ -21,7 +21,9 @@ Public Class HashAlgorithmTests
     <InlineData("CRC_32_MPEG2", "123456789", "0376E6E7")>
     <InlineData("MD_5", "123456789", "25F9E794323B453885F5181F1B624D0B")>
     <InlineData("MURMUR_HASH_2", "123456789", "DCCB0167")>
+    <InlineData("MURMUR_HASH_2", "abcdefg", "F9A1CEF3")>
     <InlineData("MURMUR_HASH_2_FFFFFFFF", "123456789", "A1C1E4A4")>
+    <InlineData("MURMUR_HASH_2_FFFFFFFF", "abcdefg", "F02294D3")>
     <InlineData("ONE_AT_A_TIME_HASH", "a", "CA2E9442")>
     <InlineData("PJW_HASH_BOOK", "123456789", "0678AEE9")>
     <InlineData("RIPE_MD_160_Managed", "abc", "8EB208F7E05D987A9B044A8E98C6B087F15A0BFC")>
@@ -34,6 +36,7 @@ Public Class HashAlgorithmTests
     <InlineData("SUM_BSD", "123456789", "D16F")>
     <InlineData("SUM_SYSV", "123456789", "01DD")>
     <InlineData("SUPER_FAST_HASH", "abc", "D2BE198A")>
+    <InlineData("SUPER_FAST_HASH", "123456789", "7A93BD40")>
     <InlineData("SUPER_FAST_HASH", "", "00000000")>
     <InlineData("SHA_1", "abc", "A9993E364706816ABA3E25717850C26C9CD0D89D")>
     <InlineData("SHA_1_Cng", "abc", "A9993E364706816ABA3E25717850C26C9CD0D89D")>
@@ -72,6 +75,8 @@ Public Class HashAlgorithmTests
     <Fact>
     Public Sub DR2CRCDependsOnTheData()
         Assert.NotEqual(Algorithms.DeadRising2.DR2CRC({1, 0, 0, 0}, 4), Algorithms.DeadRising2.DR2CRC({2, 0, 0, 0}, 4))
+        ' Every whole four-byte word counts, read little-endian; the two bytes behind them do not.
+        Assert.Equal(&H80B671C0UI, Algorithms.DeadRising2.DR2CRC(Text.Encoding.ASCII.GetBytes("1234567890"), 10))
     End Sub
 End Class
 End Namespace

@@ -7,15 +7,16 @@ Public Class DeadRising2
 
         Dim crc As UInteger = 0
         Dim t As UInteger
-        ' The "/" operator divides as Double, so a length of 10 compares l against 2.5.
-        While length / 4 > l
-            crc = buf(l)
+        ' l is a byte offset that steps one little-endian word at a time; the length Mod 4 bytes
+        ' behind the last whole word are left out.
+        While length >= l + 4
+            crc = BitConverter.ToUInt32(buf, l)
             For j As Integer = 0 To 31
                 t = (v >> 31) Xor crc
                 v = v << 1
 
                 If t And 1 Then
-                    v = v Xor &HEDB88320
+                    v = v Xor &HEDB88320UI
                 End If
 
                 crc = crc >> 1

@@ -20,7 +20,7 @@ Namespace Algorithm_Tool.Algorithms
             Dim h As UInt32 = seed Xor length
             Dim currentIndex As UInt32 = 0
 
-            Dim k As Int32
+            Dim k As UInt32
 
             While length >= 4
                 ' Builds k from four bytes in little-endian order, with byte 0 in the low bits.
@@ -40,15 +40,13 @@ Namespace Algorithm_Tool.Algorithms
                 length -= 4
             End While
 
-            Select Case length
-                Case 3
-                    h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-                Case 2
-                    h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
-                Case 1
-                    h = h Xor (bytes(currentIndex + 0) And &HFF)
-                    h = h * m
-            End Select
+            ' Each of the up to three trailing bytes is mixed in, then h is multiplied once.
+            If length >= 3 Then h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
+            If length >= 2 Then h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
+            If length >= 1 Then
+                h = h Xor (bytes(currentIndex + 0) And &HFF)
+                h = h * m
+            End If
 
             h = h Xor (h >> 13)
             h = h * m
@@ -75,7 +73,7 @@ Namespace Algorithm_Tool.Algorithms
             Dim h As UInt32 = seed Xor length
             Dim currentIndex As UInt32 = 0
 
-            Dim k As Int32
+            Dim k As UInt32
 
             While length >= 4
                 k = CType(bytes(currentIndex + 0) And &HFF, Int32)
@@ -94,15 +92,13 @@ Namespace Algorithm_Tool.Algorithms
                 length -= 4
             End While
 
-            Select Case length
-                Case 3
-                    h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-                Case 2
-                    h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
-                Case 1
-                    h = h Xor (bytes(currentIndex + 0) And &HFF)
-                    h = h * m
-            End Select
+            ' Each of the up to three trailing bytes is mixed in, then h is multiplied once.
+            If length >= 3 Then h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
+            If length >= 2 Then h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
+            If length >= 1 Then
+                h = h Xor (bytes(currentIndex + 0) And &HFF)
+                h = h * m
+            End If
 
             h = h Xor (h >> 13)
             h = h * m
@@ -330,7 +326,7 @@ Namespace Algorithm_Tool.Algorithms
                 ' ToUInt16 reads two bytes in machine order, which on Windows puts the lower-index
                 ' byte in the low bits.
                 hash += BitConverter.ToUInt16(bytes, index)
-                tmp = (BitConverter.ToUInt16(bytes, index + 2) << 11) Xor hash
+                tmp = (CType(BitConverter.ToUInt16(bytes, index + 2), UInt32) << 11) Xor hash
                 hash = (hash << 16) Xor tmp
                 hash += (hash >> 11)
                 index += 4
