@@ -15,8 +15,9 @@ Public Class Form1Tests
     End Function
 
     ''' <summary>
-    ''' Clicks Search, waits for the search thread to end and returns the log. A thread still
-    ''' running after two minutes, such as one held by a message box, is aborted and fails the test.
+    ''' Clicks Search, waits for the search thread to end and returns the log. A message box the
+    ''' search shows is closed, as a user would. A thread still running after two minutes is
+    ''' aborted and fails the test.
     ''' </summary>
     Private Shared Function Search(ByVal form As Form1) As String
         form.SearchButton.PerformClick()
@@ -27,6 +28,9 @@ Public Class Form1Tests
                 thread.Abort()
                 Assert.True(False, "The search did not end within two minutes")
             End If
+            For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form AndAlso f.IsHandleCreated).ToArray()
+                box.Invoke(New MethodInvoker(AddressOf box.Close))
+            Next
             Application.DoEvents()
         End While
         Application.DoEvents()
@@ -90,6 +94,18 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub KnownHashWithANonHexCharacterEndsTheRun()
+        Dim form As Form1 = OpenWindow(RandomFile(644))
+        form.UnknownHashCheck.Checked = False
+        form.HexInputBox.Text = "12G4"
+
+        Dim log As String = Search(form)
+        Assert.DoesNotContain("Hashstring does not exist", log)
+        Assert.EndsWith("Error fixed by admin :)", log.TrimEnd())
+        form.Close()
+    End Sub
+
+    <Fact>
     Public Sub UnknownHashQuickSearchFindsTheCrc32()
         Dim form As Form1 = OpenWindow(FileWithCrc32(644, 600))
 
@@ -132,6 +148,31 @@ Public Class Form1Tests
         Dim log As String = Search(form)
         Assert.Contains("Hash Found # CRC32 #", log)
         Assert.Contains("calculated with 101", log)
+        form.Close()
+    End Sub
+
+    ''' <summary>
+    ''' In a 41-byte file the CRC-32 of bytes 5..16 stands at 17, so only a start moved on from 0
+    ''' at the halfway point, which an odd length leaves fractional, covers it.
+    ''' </summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub FullSearchOfAnOddLengthFileMovesTheStart(ByVal unknownHash As Boolean)
+        Dim data As Byte() = RandomFile(41)
+        Dim crc As Byte() = New Algorithms.CRC_32().Compute(data.Skip(5).Take(12).ToArray())
+        crc.CopyTo(data, 17)
+        Dim form As Form1 = OpenWindow(data)
+        form.UnknownHashCheck.Checked = unknownHash
+        form.HexInputBox.Text = BitConverter.ToString(crc)
+        form.FullSearchRadio.Checked = True
+        form.SingleAlgoCheck.Checked = True
+        form.AlgorithmCombo.SelectedIndex = Form1.SecurityType.CRC32
+
+        Dim log As String = Search(form)
+        Assert.Contains("Hash found @ 17", log)
+        Assert.Contains("Calc. started @ 5", log)
+        Assert.Contains("calculated with 12", log)
         form.Close()
     End Sub
 

@@ -505,7 +505,12 @@ Public Class Form1
         Dim progressvalueinvoker As New UpdateProgressDelegate(AddressOf ProgressBarValue)
 
         ' Suchhash erzeugen zu überprüfen
-        Dim batsdayfase As Byte() = HexToBytes(Value)
+        ' A non-hex character leaves batsdayfase Nothing, which the check below reports.
+        Dim batsdayfase As Byte() = Nothing
+        Try
+            batsdayfase = HexToBytes(Value)
+        Catch
+        End Try
         ' And binds tighter than OrElse, so the accepted hash sizes are exactly 2, 3, 4, 16, 20 and
         ' 32 bytes; every other size ends the run.
         If batsdayfase Is Nothing OrElse batsdayfase.Length < 2 OrElse batsdayfase.Length > 4 And batsdayfase.Length < 16 OrElse batsdayfase.Length > 16 And batsdayfase.Length < 32 And batsdayfase.Length <> 20 OrElse batsdayfase.Length > 32 Then
@@ -757,7 +762,7 @@ Public Class Form1
             Next
             ' At the halfway point the window start moves on by one step, i restarts from it, and
             ' XStartNumeric shows the new start.
-            If i = Gesamtbytes / 2 - 1 Then
+            If i = Gesamtbytes \ 2 - 1 Then
                 bytecount = Convert.ToInt32(bytecount + Me.XPositionNumeric.Value)
                 i = bytecount
 
@@ -1071,7 +1076,7 @@ Public Class Form1
 
 
             Next
-            If i = Gesamtbytes / 2 - 1 Then
+            If i = Gesamtbytes \ 2 - 1 Then
                 bytecount = Convert.ToInt32(bytecount + Me.XPositionNumeric.Value)
                 i = bytecount
 
@@ -1155,7 +1160,11 @@ Public Class Form1
             Else
                 ' Candidates come from the bytes the text stands for, separators dropped:
                 ' "12 34 AB CD" gives 4, which selects the CRC32 family.
-                securityTypes = GetSecuritytypes(HexToBytes(HexInputBox.Text).Length)
+                ' A non-hex character leaves the list empty, and the search thread reports it.
+                Try
+                    securityTypes = GetSecuritytypes(HexToBytes(HexInputBox.Text).Length)
+                Catch
+                End Try
             End If
         Else
             If Me.SingleAlgoCheck.Checked Then
