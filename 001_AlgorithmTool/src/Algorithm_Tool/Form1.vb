@@ -1421,6 +1421,7 @@ Public Class Form1
         ' Search the file to log
         Dim path As String = getpath()
         If path IsNot Nothing Then
+            If Me.outputstream IsNot Nothing Then Me.outputstream.Close()
             Me.outputstream = New FileStream(path, FileMode.Create, FileAccess.ReadWrite, FileShare.ReadWrite)
 
             Me.LogPathBox.Text = Me.outputstream.Name

@@ -9,8 +9,6 @@ Friend NotInheritable Class Crc32
     Public Sub New(ByVal seed As UInt32)
 
         SetPolynomial(seed)
-        ' The table is built from the polynomial here, and a later SetPolynomial call does not
-        ' rebuild it.
         GenerateCRCTable()
 
     End Sub
@@ -27,6 +25,8 @@ Friend NotInheritable Class Crc32
         End If
 
         _crcTableInit = value
+        ' The table follows the polynomial, so a later call rebuilds it.
+        GenerateCRCTable()
 
     End Sub
 
