@@ -505,15 +505,15 @@ Public Class Form1
         Dim progressvalueinvoker As New UpdateProgressDelegate(AddressOf ProgressBarValue)
 
         ' Suchhash erzeugen zu überprüfen
-        ' A non-hex character leaves batsdayfase Nothing, which the check below reports.
-        Dim batsdayfase As Byte() = Nothing
+        ' A non-hex character leaves searchHash Nothing, which the check below reports.
+        Dim searchHash As Byte() = Nothing
         Try
-            batsdayfase = HexToBytes(Value)
+            searchHash = HexToBytes(Value)
         Catch
         End Try
         ' And binds tighter than OrElse, so the accepted hash sizes are exactly 2, 3, 4, 16, 20 and
         ' 32 bytes; every other size ends the run.
-        If batsdayfase Is Nothing OrElse batsdayfase.Length < 2 OrElse batsdayfase.Length > 4 And batsdayfase.Length < 16 OrElse batsdayfase.Length > 16 And batsdayfase.Length < 32 And batsdayfase.Length <> 20 OrElse batsdayfase.Length > 32 Then
+        If searchHash Is Nothing OrElse searchHash.Length < 2 OrElse searchHash.Length > 4 And searchHash.Length < 16 OrElse searchHash.Length > 16 And searchHash.Length < 32 And searchHash.Length <> 20 OrElse searchHash.Length > 32 Then
             MsgBox("No hash or Hash of wrong length", MsgBoxStyle.Critical)
             CloseOP(True)
         End If
@@ -524,7 +524,7 @@ Public Class Form1
 
         ' Only the first occurrence is used; its index is reported as the hash position for every
         ' match in this run.
-        Dim indexes As List(Of Long) = Me.Getbytes(batsdayfase, 0, True, Gesamtbytes)
+        Dim indexes As List(Of Long) = Me.Getbytes(searchHash, 0, True, Gesamtbytes)
 
         If indexes.Count = 0 Then
             MsgBox("Hashstring does not exist", MsgBoxStyle.Exclamation)
@@ -575,11 +575,11 @@ Public Class Form1
 
 
                     ' Test 1 wenn hash von 2 bytes nach start begginnt
-                    If Me.CompareBytes(Me.ComputeData(type, HashbyteBlocks), batsdayfase) Then
+                    If Me.CompareBytes(Me.ComputeData(type, HashbyteBlocks), searchHash) Then
                         ' HashBase takes its arguments in the same order as FoundLog: hash, type,
                         ' hash position, calculation start and calculation length.
-                        found = New HashBase(batsdayfase, type, indexes(0), 0, HashbyteBlocks.Length)
-                        Me.FoundLog(batsdayfase, type, indexes(0), 0, HashbyteBlocks.Length)
+                        found = New HashBase(searchHash, type, indexes(0), 0, HashbyteBlocks.Length)
+                        Me.FoundLog(searchHash, type, indexes(0), 0, HashbyteBlocks.Length)
                         If foundHashes.Contains(found) = False Then
                             foundHashes.Add(found)
                         End If
@@ -605,9 +605,9 @@ Public Class Form1
                             Array.Resize(Filter2, Gesamtbytes - i)
                             Array.Copy(binaryfile, i, Filter2, 0, Filter2.Length)
 
-                            If Me.CompareBytes(Me.ComputeData(type, Filter2), batsdayfase) Then
-                                found = New HashBase(batsdayfase, type, indexes(0), i, Filter2.Length)
-                                Me.FoundLog(batsdayfase, type, indexes(0), i, Filter2.Length)
+                            If Me.CompareBytes(Me.ComputeData(type, Filter2), searchHash) Then
+                                found = New HashBase(searchHash, type, indexes(0), i, Filter2.Length)
+                                Me.FoundLog(searchHash, type, indexes(0), i, Filter2.Length)
 
                                 If foundHashes.Contains(found) = False Then
                                     foundHashes.Add(found)
@@ -698,10 +698,10 @@ Public Class Form1
                 End If
 
                 If i >= 4 Then
-                    If Me.CompareBytes(Me.ComputeData(type, HashbyteBlocks), batsdayfase) Then
+                    If Me.CompareBytes(Me.ComputeData(type, HashbyteBlocks), searchHash) Then
 
-                        found = New HashBase(batsdayfase, type, indexes(0), bytecount, HashbyteBlocks.Length)
-                        Me.FoundLog(batsdayfase, type, indexes(0), bytecount, HashbyteBlocks.Length)
+                        found = New HashBase(searchHash, type, indexes(0), bytecount, HashbyteBlocks.Length)
+                        Me.FoundLog(searchHash, type, indexes(0), bytecount, HashbyteBlocks.Length)
 
                         If foundHashes.Contains(found) = False Then
                             foundHashes.Add(found)
@@ -729,13 +729,13 @@ Public Class Form1
 
                 End If
                 ' Test 2 wenn hash von 2 bytes vor Start begginnt
-                If Me.CompareBytes(Me.ComputeData(type, Filter2), batsdayfase) Then
+                If Me.CompareBytes(Me.ComputeData(type, Filter2), searchHash) Then
 
                     ' Unlike test 1, the step below is added without a bound check. The test at
                     ' the end of the loop body ends the loop once bytecount reaches the file
                     ' length.
-                    found = New HashBase(batsdayfase, type, indexes(0), bytecount, Filter2.Length)
-                    Me.FoundLog(batsdayfase, type, indexes(0), bytecount, Filter2.Length)
+                    found = New HashBase(searchHash, type, indexes(0), bytecount, Filter2.Length)
+                    Me.FoundLog(searchHash, type, indexes(0), bytecount, Filter2.Length)
 
                     ' Possibly to Same hash two times
                     If foundHashes.Contains(found) = False Then
