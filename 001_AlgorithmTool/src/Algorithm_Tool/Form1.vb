@@ -109,7 +109,7 @@ Public Class Form1
     Public Sub FoundLog(ByVal hash As Byte(), ByVal Type As SecurityType, ByVal Hashstart As Integer, ByVal Calculationstart As Integer, ByVal Calculationlength As Integer)
         Dim log As New Text.StringBuilder
 
-        Dim paragraphe = log.AppendLine("Hash Found # " & Type.ToString & " #")
+        log.AppendLine("Hash Found # " & Type.ToString & " #")
 
         log.AppendLine("Hashvalue = " & BitConverter.ToString(hash).Replace("-", ""))
 
@@ -314,11 +314,11 @@ Public Class Form1
                 Return hash
 
             Case SecurityType.ADLER16
-                Dim adler_16_1 As New Algorithm_Tool.Algorithms.ADLER_16
-                Return adler_16_1.Compute(Data)
+                Dim adler_16 As New Algorithm_Tool.Algorithms.ADLER_16
+                Return adler_16.Compute(Data)
             Case SecurityType.ADLER32
-                Dim adler_16_2 As New Algorithm_Tool.Algorithms.ADLER_32
-                Return adler_16_2.Compute(Data)
+                Dim adler_32 As New Algorithm_Tool.Algorithms.ADLER_32
+                Return adler_32.Compute(Data)
 
             Case SecurityType.Checksum16
                 Dim checksum_16 As New Algorithm_Tool.Algorithms.CHECKSUM_16
@@ -805,7 +805,7 @@ Public Class Form1
         If Me.ToolStripButton4.Checked Then
             Dim shutdowndialog As New shutdown
 
-            Dim result As DialogResult = shutdowndialog.ShowDialog()
+            shutdowndialog.ShowDialog()
         End If
 
         ' Ende
@@ -1107,7 +1107,7 @@ Public Class Form1
         If Me.ToolStripButton4.Checked Then
             Dim shutdowndialog As New shutdown
 
-            Dim result As DialogResult = shutdowndialog.ShowDialog()
+            shutdowndialog.ShowDialog()
         End If
         Me.CloseOP(True)
 
@@ -1146,7 +1146,7 @@ Public Class Form1
         ' Check what algorithms should be used
         If Not Me.UnknownHashCheck.Checked Then
             If String.IsNullOrEmpty(HexInputBox.Text.Replace(" ", "")) Then
-                Dim result As MsgBoxResult = MsgBox("No Pattern.", MsgBoxStyle.Exclamation, Nothing)
+                MsgBox("No Pattern.", MsgBoxStyle.Exclamation, Nothing)
                 Exit Sub
             End If
         End If
@@ -1312,7 +1312,7 @@ Public Class Form1
         Infotext.AppendLine("")
         Infotext.AppendLine("Supported Hashes: ADLER-16, ADLER-32, CHECKSUM-16, CHECKSUM-32, CRC-16, CRC-16/CCIITT-FFFF, CRC-16/CCIITT-1D0F, CRC-16/CCIITT, CRC-24, CRC-32, CRC-32-BZIP2, CRC-32-JAM, CRC-32-MPEG2, MD5, SHA1, SHA2-256")
 
-        Dim result As DialogResult = MessageBox.Show(Infotext.ToString(), "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        MessageBox.Show(Infotext.ToString(), "About", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
     End Sub
 
