@@ -187,7 +187,7 @@ Public Class Form1
 
             End If
 
-            Invoke(New XenableButtton(AddressOf EnableButton), True)
+            Invoke(New XenableButton(AddressOf EnableButton), True)
         Else
             ProgressBarValue(0, True)
             SearchButton.Text = "Search"
@@ -220,7 +220,7 @@ Public Class Form1
     End Sub
     Public Delegate Sub XButtontext(ByVal value As String)
     Public Delegate Sub xsetCombobox(ByVal value As String, ByVal index As Integer)
-    Public Delegate Sub XenableButtton(ByVal value As Boolean)
+    Public Delegate Sub XenableButton(ByVal value As Boolean)
     Public Delegate Sub xwriteLogs(ByVal formatter As Formatter, ByVal value As String)
     Public Delegate Sub xsetcheck(ByVal value As Boolean)
     Public Delegate Sub xClearLog()
@@ -493,14 +493,14 @@ Public Class Form1
     ''' Known-hash search. It checks the entered hash, finds its first occurrence in the file, then
     ''' looks for the byte range whose checksum equals it.
     ''' </summary>
-    Private Sub SearchProcess2(ByVal Value As String, ByVal bytecount As Integer)
+    Private Sub SearchKnownHash(ByVal Value As String, ByVal bytecount As Integer)
 
         Dim found As HashBase
         Dim HashbyteBlocks As Byte() = New Byte() {}
         Dim Filter2 As Byte() = New Byte() {}
 
         foundHashes = New List(Of HashBase)
-        Dim progresss As Integer = 0
+        Dim progress As Integer = 0
         ' Progressvaluefunciton
         Dim progressvalueinvoker As New UpdateProgressDelegate(AddressOf ProgressBarValue)
 
@@ -533,7 +533,7 @@ Public Class Form1
         End If
 
         ' Enable Cancel Button
-        Invoke(New XenableButtton(AddressOf EnableButton), False)
+        Invoke(New XenableButton(AddressOf EnableButton), False)
         ' Teste alle möglichen bytes einstellungen
         If Me.FullSearchRadio.Checked = False Then
             ' In the quick phase, each pass i hashes the file with its last i bytes dropped (test
@@ -559,10 +559,10 @@ Public Class Form1
                 Array.Copy(binaryfile, 0, HashbyteBlocks, 0, HashbyteBlocks.Length)
 
                 ' i runs from 0 to 511, so progress runs from 0 to 99; i = 256 gives 50.
-                progresss = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / 512 * 100), 2))
+                progress = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / 512 * 100), 2))
 
                 Try
-                    Me.Invoke(progressvalueinvoker, New Object() {progresss, False})
+                    Me.Invoke(progressvalueinvoker, New Object() {progress, False})
                 Catch
                 End Try
 
@@ -678,12 +678,12 @@ Public Class Form1
 
             ' Progress is measured against half the file, so i = 250 of 1000 bytes gives 50. Any
             ' exception from the UI update is swallowed by the Catch and the search goes on.
-            progresss = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / (Gesamtbytes / 2) * 100), 2))
+            progress = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / (Gesamtbytes / 2) * 100), 2))
             Try
                 If Me.InvokeRequired Then
-                    Invoke(progressvalueinvoker, New Object() {progresss, False})
+                    Invoke(progressvalueinvoker, New Object() {progress, False})
                 Else
-                    progressvalueinvoker.Invoke(progresss, False)
+                    progressvalueinvoker.Invoke(progress, False)
                 End If
 
             Catch
@@ -820,7 +820,7 @@ Public Class Form1
     ''' Unknown-hash search. It hashes candidate ranges with every selected type and looks for each
     ''' result in the file; any occurrence counts as a match.
     ''' </summary>
-    Private Sub SearchProcess2(ByVal bytecount As Integer)
+    Private Sub SearchUnknownHash(ByVal bytecount As Integer)
 
 
         ' Filters, 2 different
@@ -842,7 +842,7 @@ Public Class Form1
         Dim Gesamtbytes As Integer = binaryfile.Length
 
         ' Enable Cancel Button
-        Invoke(New XenableButtton(AddressOf EnableButton), False)
+        Invoke(New XenableButton(AddressOf EnableButton), False)
         ' Teste alle möglichen bytes einstellungen
         If Me.FullSearchRadio.Checked = False Then
             Me.Logger.Invoke(xwriteLogsInvoker, Formatter.DebugOutput, "GO!")
@@ -865,12 +865,12 @@ Public Class Form1
                 Array.Copy(binaryfile, 0, Filter1, 0, Filter1.Length)
                 System.Windows.Forms.Application.DoEvents()
 
-                Dim progresss = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / 512 * 100), 2))
+                Dim progress = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / 512 * 100), 2))
                 ' dby() is on another thread
                 If Me.InvokeRequired Then
-                    Me.Invoke(progressvalueinvoker, New Object() {progresss, False})
+                    Me.Invoke(progressvalueinvoker, New Object() {progress, False})
                 Else
-                    progressvalueinvoker.Invoke(progresss, False)
+                    progressvalueinvoker.Invoke(progress, False)
                 End If
 
 
@@ -1001,11 +1001,11 @@ Public Class Form1
             End If
             Array.Copy(binaryfile, bytecount, Filter2, 0, Filter2.Length)
 
-            Dim progresss = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / (Gesamtbytes / 2) * 100), 2))
+            Dim progress = Convert.ToInt32(Math.Round(Convert.ToDecimal(i / (Gesamtbytes / 2) * 100), 2))
             If Me.InvokeRequired Then
-                Me.Invoke(progressvalueinvoker, New Object() {progresss, False})
+                Me.Invoke(progressvalueinvoker, New Object() {progress, False})
             Else
-                progressvalueinvoker.Invoke(progresss, False)
+                progressvalueinvoker.Invoke(progress, False)
             End If
 
             For Each type As SecurityType In securityTypes
@@ -1117,12 +1117,12 @@ Public Class Form1
     ''' <summary>
     ''' Thread entry for a known hash; it reads the hex text and start offset from the controls.
     ''' </summary>
-    Public Sub ProcessSearch1()
-        SearchProcess2(Me.HexInputBox.Text, Convert.ToInt32(Me.XStartNumeric.Value))
+    Public Sub ProcessKnownHashSearch()
+        SearchKnownHash(Me.HexInputBox.Text, Convert.ToInt32(Me.XStartNumeric.Value))
     End Sub
 
-    Public Sub ProcessSearch2()
-        SearchProcess2(Convert.ToInt32(Me.XStartNumeric.Value))
+    Public Sub ProcessUnknownHashSearch()
+        SearchUnknownHash(Convert.ToInt32(Me.XStartNumeric.Value))
     End Sub
 
 
@@ -1192,12 +1192,12 @@ Public Class Form1
         If Me.UnknownHashCheck.Checked Then
             ' Threads start as foreground threads, so a running search keeps the process alive;
             ' closing the form stops it through closeapp.
-            BinarySearchThread = New Threading.Thread(AddressOf Me.ProcessSearch2)
+            BinarySearchThread = New Threading.Thread(AddressOf Me.ProcessUnknownHashSearch)
             BinarySearchThread.Start()
             Exit Sub
         End If
         ' the hash is known so only search for params hash
-        BinarySearchThread = New Threading.Thread(AddressOf Me.ProcessSearch1)
+        BinarySearchThread = New Threading.Thread(AddressOf Me.ProcessKnownHashSearch)
         BinarySearchThread.Start()
 
     End Sub
