@@ -37,7 +37,7 @@ Partial Class Form1
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.ClearLogMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
-        Me.PositionLabel = New System.Windows.Forms.Label()
+        Me.AlgorithmLabel = New System.Windows.Forms.Label()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.LoadFileButton = New System.Windows.Forms.Button()
         Me.LogPathBox = New System.Windows.Forms.TextBox()
@@ -48,14 +48,14 @@ Partial Class Form1
         Me.StopAtFirstCheck = New System.Windows.Forms.CheckBox()
         Me.XPositionNumeric = New System.Windows.Forms.NumericUpDown()
         Me.UseFirstCheck = New System.Windows.Forms.CheckBox()
-        Me.HintLabel = New System.Windows.Forms.Label()
+        Me.SlideoverLabel = New System.Windows.Forms.Label()
         Me.SingleAlgoCheck = New System.Windows.Forms.CheckBox()
-        Me.RangeLabel = New System.Windows.Forms.Label()
+        Me.StartLabel = New System.Windows.Forms.Label()
         Me.XStartNumeric = New System.Windows.Forms.NumericUpDown()
         Me.UnknownHashCheck = New System.Windows.Forms.CheckBox()
         Me.SearchButton = New System.Windows.Forms.Button()
         Me.AlgorithmCombo = New System.Windows.Forms.ComboBox()
-        Me.ComboLabel = New System.Windows.Forms.Label()
+        Me.HashLabel = New System.Windows.Forms.Label()
         Me.HexInputBox = New System.Windows.Forms.TextBox()
         Me.ColorDialog1 = New System.Windows.Forms.ColorDialog()
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
@@ -174,17 +174,17 @@ Partial Class Form1
         'GroupBox2
         '
         Me.GroupBox2.BackColor = System.Drawing.Color.Transparent
-        Me.GroupBox2.Controls.Add(Me.PositionLabel)
+        Me.GroupBox2.Controls.Add(Me.AlgorithmLabel)
         Me.GroupBox2.Controls.Add(Me.GroupBox1)
         Me.GroupBox2.Controls.Add(Me.UnknownHashCheck)
         Me.GroupBox2.Controls.Add(Me.SearchButton)
         Me.GroupBox2.Controls.Add(Me.AlgorithmCombo)
-        Me.GroupBox2.Controls.Add(Me.ComboLabel)
+        Me.GroupBox2.Controls.Add(Me.HashLabel)
         Me.GroupBox2.Controls.Add(Me.HexInputBox)
         Me.GroupBox2.Controls.Add(Me.XPositionNumeric)
         Me.GroupBox2.Controls.Add(Me.SingleAlgoCheck)
-        Me.GroupBox2.Controls.Add(Me.RangeLabel)
-        Me.GroupBox2.Controls.Add(Me.HintLabel)
+        Me.GroupBox2.Controls.Add(Me.StartLabel)
+        Me.GroupBox2.Controls.Add(Me.SlideoverLabel)
         Me.GroupBox2.Controls.Add(Me.XStartNumeric)
         Me.GroupBox2.Dock = System.Windows.Forms.DockStyle.Top
         Me.GroupBox2.Location = New System.Drawing.Point(0, 39)
@@ -194,14 +194,14 @@ Partial Class Form1
         Me.GroupBox2.TabStop = False
         Me.GroupBox2.Text = "Options"
         '
-        'PositionLabel
+        'AlgorithmLabel
         '
-        Me.PositionLabel.AutoSize = True
-        Me.PositionLabel.Location = New System.Drawing.Point(10, 55)
-        Me.PositionLabel.Name = "Label5"
-        Me.PositionLabel.Size = New System.Drawing.Size(50, 13)
-        Me.PositionLabel.TabIndex = 27
-        Me.PositionLabel.Text = "Hash to:"
+        Me.AlgorithmLabel.AutoSize = True
+        Me.AlgorithmLabel.Location = New System.Drawing.Point(10, 55)
+        Me.AlgorithmLabel.Name = "Label5"
+        Me.AlgorithmLabel.Size = New System.Drawing.Size(50, 13)
+        Me.AlgorithmLabel.TabIndex = 27
+        Me.AlgorithmLabel.Text = "Hash to:"
         '
         'GroupBox1
         '
@@ -313,14 +313,14 @@ Partial Class Form1
         Me.UseFirstCheck.Text = "All hashes for Searchstring"
         Me.UseFirstCheck.UseVisualStyleBackColor = True
         '
-        'HintLabel
+        'SlideoverLabel
         '
-        Me.HintLabel.AutoSize = True
-        Me.HintLabel.Location = New System.Drawing.Point(105, 95)
-        Me.HintLabel.Name = "Label2"
-        Me.HintLabel.Size = New System.Drawing.Size(53, 13)
-        Me.HintLabel.TabIndex = 21
-        Me.HintLabel.Text = "Slideover"
+        Me.SlideoverLabel.AutoSize = True
+        Me.SlideoverLabel.Location = New System.Drawing.Point(105, 95)
+        Me.SlideoverLabel.Name = "Label2"
+        Me.SlideoverLabel.Size = New System.Drawing.Size(53, 13)
+        Me.SlideoverLabel.TabIndex = 21
+        Me.SlideoverLabel.Text = "Slideover"
         '
         'SingleAlgoCheck
         '
@@ -332,14 +332,14 @@ Partial Class Form1
         Me.SingleAlgoCheck.Text = "use only selected Hash"
         Me.SingleAlgoCheck.UseVisualStyleBackColor = True
         '
-        'RangeLabel
+        'StartLabel
         '
-        Me.RangeLabel.AutoSize = True
-        Me.RangeLabel.Location = New System.Drawing.Point(10, 95)
-        Me.RangeLabel.Name = "Label3"
-        Me.RangeLabel.Size = New System.Drawing.Size(29, 13)
-        Me.RangeLabel.TabIndex = 8
-        Me.RangeLabel.Text = "Start"
+        Me.StartLabel.AutoSize = True
+        Me.StartLabel.Location = New System.Drawing.Point(10, 95)
+        Me.StartLabel.Name = "Label3"
+        Me.StartLabel.Size = New System.Drawing.Size(29, 13)
+        Me.StartLabel.TabIndex = 8
+        Me.StartLabel.Text = "Start"
         '
         'XStartNumeric
         '
@@ -380,14 +380,14 @@ Partial Class Form1
         Me.AlgorithmCombo.Size = New System.Drawing.Size(241, 21)
         Me.AlgorithmCombo.TabIndex = 19
         '
-        'ComboLabel
+        'HashLabel
         '
-        Me.ComboLabel.AutoSize = True
-        Me.ComboLabel.Location = New System.Drawing.Point(10, 16)
-        Me.ComboLabel.Name = "Label1"
-        Me.ComboLabel.Size = New System.Drawing.Size(32, 13)
-        Me.ComboLabel.TabIndex = 9
-        Me.ComboLabel.Text = "Hash"
+        Me.HashLabel.AutoSize = True
+        Me.HashLabel.Location = New System.Drawing.Point(10, 16)
+        Me.HashLabel.Name = "Label1"
+        Me.HashLabel.Size = New System.Drawing.Size(32, 13)
+        Me.HashLabel.TabIndex = 9
+        Me.HashLabel.Text = "Hash"
         '
         'HexInputBox
         '
@@ -518,16 +518,16 @@ Partial Class Form1
     Friend WithEvents StopAtFirstCheck As System.Windows.Forms.CheckBox
     Friend WithEvents XPositionNumeric As System.Windows.Forms.NumericUpDown
     Friend WithEvents UseFirstCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents HintLabel As System.Windows.Forms.Label
+    Friend WithEvents SlideoverLabel As System.Windows.Forms.Label
     Friend WithEvents SingleAlgoCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents RangeLabel As System.Windows.Forms.Label
+    Friend WithEvents StartLabel As System.Windows.Forms.Label
     Friend WithEvents XStartNumeric As System.Windows.Forms.NumericUpDown
     Friend WithEvents UnknownHashCheck As System.Windows.Forms.CheckBox
     Friend WithEvents SearchButton As System.Windows.Forms.Button
     Friend WithEvents AlgorithmCombo As System.Windows.Forms.ComboBox
-    Friend WithEvents ComboLabel As System.Windows.Forms.Label
+    Friend WithEvents HashLabel As System.Windows.Forms.Label
     Friend WithEvents HexInputBox As System.Windows.Forms.TextBox
-    Friend WithEvents PositionLabel As System.Windows.Forms.Label
+    Friend WithEvents AlgorithmLabel As System.Windows.Forms.Label
     Friend WithEvents LoadFileButton As System.Windows.Forms.Button
     Friend WithEvents LogPathBox As System.Windows.Forms.TextBox
     Friend WithEvents SaveLogCheck As System.Windows.Forms.CheckBox
