@@ -24,10 +24,10 @@ Namespace Algorithm_Tool.Algorithms
 
             While length >= 4
                 ' Builds k from four bytes in little-endian order, with byte 0 in the low bits.
-                k = CType(bytes(currentIndex + 0) And &HFF, Int32)
-                k = k Or (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
-                k = k Or (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-                k = k Or (CType((bytes(currentIndex + 3) And &HFF), Int32) << 24)
+                k = bytes(currentIndex + 0) And &HFF
+                k = k Or ((bytes(currentIndex + 1) And &HFF) << 8)
+                k = k Or ((bytes(currentIndex + 2) And &HFF) << 16)
+                k = k Or ((bytes(currentIndex + 3) And &HFF) << 24)
 
                 k *= m
                 k = k Xor (k >> r)
@@ -41,8 +41,8 @@ Namespace Algorithm_Tool.Algorithms
             End While
 
             ' Each of the up to three trailing bytes is mixed in, then h is multiplied once.
-            If length >= 3 Then h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-            If length >= 2 Then h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
+            If length >= 3 Then h = h Xor ((bytes(currentIndex + 2) And &HFF) << 16)
+            If length >= 2 Then h = h Xor ((bytes(currentIndex + 1) And &HFF) << 8)
             If length >= 1 Then
                 h = h Xor (bytes(currentIndex + 0) And &HFF)
                 h = h * m
@@ -76,10 +76,10 @@ Namespace Algorithm_Tool.Algorithms
             Dim k As UInt32
 
             While length >= 4
-                k = CType(bytes(currentIndex + 0) And &HFF, Int32)
-                k = k Or (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
-                k = k Or (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-                k = k Or (CType((bytes(currentIndex + 3) And &HFF), Int32) << 24)
+                k = bytes(currentIndex + 0) And &HFF
+                k = k Or ((bytes(currentIndex + 1) And &HFF) << 8)
+                k = k Or ((bytes(currentIndex + 2) And &HFF) << 16)
+                k = k Or ((bytes(currentIndex + 3) And &HFF) << 24)
 
                 k *= m
                 k = k Xor (k >> r)
@@ -93,8 +93,8 @@ Namespace Algorithm_Tool.Algorithms
             End While
 
             ' Each of the up to three trailing bytes is mixed in, then h is multiplied once.
-            If length >= 3 Then h = h Xor (CType((bytes(currentIndex + 2) And &HFF), Int32) << 16)
-            If length >= 2 Then h = h Xor (CType((bytes(currentIndex + 1) And &HFF), Int32) << 8)
+            If length >= 3 Then h = h Xor ((bytes(currentIndex + 2) And &HFF) << 16)
+            If length >= 2 Then h = h Xor ((bytes(currentIndex + 1) And &HFF) << 8)
             If length >= 1 Then
                 h = h Xor (bytes(currentIndex + 0) And &HFF)
                 h = h * m
@@ -308,10 +308,7 @@ Namespace Algorithm_Tool.Algorithms
 
             ' Empty input returns the four-byte value 0, like every other input's four bytes.
             If len = 0 Then
-
-                Dim rbytes As Byte() = New [Byte](3) {}
-                rbytes(0) = &H0
-                Return rbytes
+                Return New Byte(3) {}
             End If
 
             hash = Convert.ToUInt32(len)
@@ -341,19 +338,16 @@ Namespace Algorithm_Tool.Algorithms
                     hash = hash Xor (hash << 16)
                     hash = hash Xor (CType(bytes(index + 2), UInt32) << 18)
                     hash += hash >> 11
-                    Exit Select
 
                 Case 2
                     hash += BitConverter.ToUInt16(bytes, index)
                     hash = hash Xor (hash << 11)
                     hash += hash >> 17
-                    Exit Select
 
                 Case 1
                     hash += bytes(index)
                     hash = hash Xor (hash << 10)
                     hash += hash >> 1
-                    Exit Select
             End Select
 
             '/* Force "avalanching" of final 127 bits */
@@ -597,7 +591,7 @@ Namespace Algorithm_Tool.Algorithms
 
                 ' rem holds the top nibble of value. It is folded down into bits 4 to 7 and then
                 ' cleared, so value stays below &H10000000 after every byte.
-                [rem] = (CUInt(&HF0000000UI)) And value
+                [rem] = &HF0000000UI And value
                 value = value Xor ([rem] >> 24)
                 value = value And (Not [rem])
 
