@@ -3,8 +3,8 @@ Friend NotInheritable Class Crc32
 
     Private Sbox() As UInt32 = Nothing
 
-    Private _crcTableInit As UInt32 = &HEDB88320UI
-    Private _crcMTableInit As UInt32 = &HFFFFFFFFUI
+    Private _polynomial As UInt32 = &HEDB88320UI
+    Private _currentCrc As UInt32 = &HFFFFFFFFUI
 
     Public Sub New(ByVal seed As UInt32)
 
@@ -14,7 +14,7 @@ Friend NotInheritable Class Crc32
     End Sub
 
     Public Function GetPolynomial() As UInt32
-        Return _crcTableInit
+        Return _polynomial
     End Function
 
     Public Sub SetPolynomial(ByVal value As UInt32)
@@ -24,14 +24,14 @@ Friend NotInheritable Class Crc32
             Throw New System.Exception("Parameter 'value' must be between 0 and uint.MaxValue")
         End If
 
-        _crcTableInit = value
+        _polynomial = value
         ' The table follows the polynomial, so a later call rebuilds it.
         GenerateCRCTable()
 
     End Sub
 
     Public Function GetCurrentCrc() As UInt32
-        Return _crcMTableInit
+        Return _currentCrc
     End Function
 
     Public Sub SetCurrentCrc(ByVal value As UInt32)
@@ -41,7 +41,7 @@ Friend NotInheritable Class Crc32
             Throw New System.Exception("Parameter 'value' must be between 0 and uint.MaxValue")
         End If
 
-        _crcMTableInit = value
+        _currentCrc = value
     End Sub
 
     Private Sub GenerateCRCTable()
