@@ -7,10 +7,10 @@ Namespace Algorithm_Tool.Algorithms
 
 #Region " Hash Variables "
         ''' <summary>
-        ''' m_Length holds the running 32-bit register that every byte is folded into. m_State only
+        ''' m_Register is the running 32-bit register that every byte is folded into. m_State only
         ''' ever receives the last value read through GetHash.
         ''' </summary>
-        Private m_FirstBlockCached As Boolean = False, m_Length As UInt32 = 0, m_State As UInt32 = 0
+        Private m_FirstBlockCached As Boolean = False, m_Register As UInt32 = 0, m_State As UInt32 = 0
         ''' <summary>
         ''' This zeroed array is replaced by the default table in the constructor, so lookups never
         ''' run against it.
@@ -96,9 +96,9 @@ Namespace Algorithm_Tool.Algorithms
         ''' <summary>
         ''' These are Shared, so every throw from every instance reuses the same Exception object.
         ''' </summary>
-        Private Shared cur_exception As New Exception("Call TransformFinalBlock Instead")
-        Private Shared cur_exception2 As New Exception("Data length Is < 4")
-        Private Shared cur_exception3 As New Exception("Invalid amount Of Table Entries")
+        Private Shared ShortDataException As New Exception("Call TransformFinalBlock Instead")
+        Private Shared ShortLengthException As New Exception("Data length Is < 4")
+        Private Shared TableSizeException As New Exception("Invalid amount Of Table Entries")
 #End Region
 
 #Region " Constructors "
@@ -143,7 +143,7 @@ Namespace Algorithm_Tool.Algorithms
             Set(ByVal value() As UInt32)
                 ' Anything but exactly 1024 entries is rejected. Lookup can index up to &H3FC + 3
                 ' = 1023.
-                If value.Length <> &H400 Then Throw cur_exception3
+                If value.Length <> &H400 Then Throw TableSizeException
                 ' A previously supplied custom array is zeroed in place when it is replaced. A
                 ' caller must not reuse that array after passing a different table or calling
                 ' Reset.
@@ -177,7 +177,7 @@ Namespace Algorithm_Tool.Algorithms
             ' res is the first four bytes read big-endian, and the register starts at its
             ' complement. For example, bytes 01 02 03 04 give &H01020304 and a register of
             ' &HFEFDFCFB.
-            m_Length = Not (res Or Data(3))
+            m_Register = Not (res Or Data(3))
             m_FirstBlockCached = True
         End Sub
 
@@ -200,8 +200,8 @@ Namespace Algorithm_Tool.Algorithms
             ' The 4-byte minimum applies only until the first block is cached. Later blocks may be
             ' any length, including empty.
             If Not m_FirstBlockCached Then
-                If Data.Length < 4 Then Throw cur_exception
-                If Length < 4 Then Throw cur_exception2
+                If Data.Length < 4 Then Throw ShortDataException
+                If Length < 4 Then Throw ShortLengthException
             End If
             TransformBlockDirect(Data, Length)
         End Sub
@@ -230,8 +230,8 @@ Namespace Algorithm_Tool.Algorithms
         ''' <param name="Length">Length Of Buffer To Fast Compute</param>
         Public Function TransformFinalBlock(ByVal Data() As Byte, ByVal Length As UInt64) As UInt32
             If Not m_FirstBlockCached Then
-                If Data.Length < 4 Then Throw cur_exception
-                If Length < 4 Then Throw cur_exception2
+                If Data.Length < 4 Then Throw ShortDataException
+                If Length < 4 Then Throw ShortLengthException
             End If
             TransformBlockDirect(Data, Length)
             ' Nothing is reset here. Hashing another file on this instance needs Reset first, or
@@ -264,15 +264,15 @@ Namespace Algorithm_Tool.Algorithms
             ' runs.
             While i <= Length - 1
                 'Shuffle Bytes
-                j = (rotate32(m_Length, 10, RotationDirection.Right) And &H3FC)
+                j = (rotate32(m_Register, 10, RotationDirection.Right) And &H3FC)
                 ' j must be taken before this shift, because the shift discards the top byte it
                 ' was built from.
-                m_Length = m_Length << 8
+                m_Register = m_Register << 8
                 ' A Length larger than Data.Length throws an IndexOutOfRangeException here. CInt
                 ' also throws for an index above Int32.MaxValue.
-                m_Length = m_Length Or Data(CInt(i))
+                m_Register = m_Register Or Data(CInt(i))
                 j = Lookup(j)
-                m_Length = m_Length Xor j
+                m_Register = m_Register Xor j
                 i += 1UL
             End While
         End Sub
@@ -310,9 +310,9 @@ Namespace Algorithm_Tool.Algorithms
         ''' <param name="State">State Value to Extract</param>
         Private Function Lookup(ByVal State As UInt32) As UInt32
             Dim buf(3) As Byte
-            For INT As Byte = 0 To 3
+            For i As Byte = 0 To 3
                 ' Every table entry must be 0..255 because each one is narrowed with CByte.
-                buf(INT) = CByte(CurrentTable(State + INT))
+                buf(i) = CByte(CurrentTable(State + i))
             Next
 
             'Reverse Bytes And Convert To UInt32
@@ -329,9 +329,9 @@ Namespace Algorithm_Tool.Algorithms
         ''' </summary>
         Public ReadOnly Property GetHash() As UInt32
             Get
-                ' This is the complement of the register. Reading it leaves m_Length untouched, so
+                ' This is the complement of the register. Reading it leaves m_Register untouched, so
                 ' repeated reads return the same value.
-                m_State = Not m_Length
+                m_State = Not m_Register
                 Return m_State
             End Get
         End Property
@@ -367,7 +367,7 @@ Namespace Algorithm_Tool.Algorithms
             ' length, the setter throws after the state is already reset, and the old table stays.
             m_FirstBlockCached = False
             m_State = 0UI
-            m_Length = 0UI
+            m_Register = 0UI
             CurrentTable = CustomTable
         End Sub
 
