@@ -12,14 +12,14 @@ namespace d3saveencrypt
                 return;
             }
             byte[] data = File.ReadAllBytes(args[0]);
-            ulong key = 3485666093803610139UL;
+            ulong key = 0x305F92D82EC9A01B;
             for (int i = 0; i < data.Length; i++)
             {
                 // Keep the input byte; the key update needs it, not the XORed output.
-                byte num = data[i];
-                data[i] = (byte)((ulong)data[i] ^ (key & 255UL));
+                byte plain = data[i];
+                data[i] = (byte)(data[i] ^ (key & 255UL));
                 // Rotate right one byte, folding the input byte into the new top byte.
-                key = ((key ^ (ulong)num) << 56 | key >> 8);
+                key = ((key ^ plain) << 56 | key >> 8);
             }
             File.WriteAllBytes(args[0], data);
         }
